@@ -116,7 +116,7 @@ Public Class Form2
 
         Dim bmp2 As Bitmap
         bmp2 = New Bitmap(256, 256)
-        bmp2.SetResolution(bmp1.HorizontalResolution, bmp1.VerticalResolution)
+        If bmp1.HorizontalResolution > 0 And bmp1.VerticalResolution > 0 Then bmp2.SetResolution(bmp1.HorizontalResolution, bmp1.VerticalResolution)
         Dim g As Graphics = Graphics.FromImage(bmp2)
         ' Location is zero or negative after dragging, so this copies the square visible in the
         ' 256 Panel1.
@@ -139,7 +139,7 @@ Public Class Form2
         If Not IsNothing(bmp1) And RootFileName <> "" Then
             newbmp = bmp1
             bmp3 = New Bitmap(newbmp.Width, newbmp.Height)
-            bmp3.SetResolution(newbmp.HorizontalResolution, newbmp.VerticalResolution)
+            If newbmp.HorizontalResolution > 0 And newbmp.VerticalResolution > 0 Then bmp3.SetResolution(newbmp.HorizontalResolution, newbmp.VerticalResolution)
             Dim g3 As Graphics = Graphics.FromImage(bmp3)
 
 
@@ -161,7 +161,7 @@ Public Class Form2
                 For j = 0 To mapy - 1
                     Dim g As Graphics
                     bmp2 = New Bitmap(256, 256)
-                    bmp2.SetResolution(newbmp.HorizontalResolution, newbmp.VerticalResolution)
+                    If newbmp.HorizontalResolution > 0 And newbmp.VerticalResolution > 0 Then bmp2.SetResolution(newbmp.HorizontalResolution, newbmp.VerticalResolution)
                     g = Graphics.FromImage(bmp2)
                     ' Places the image so the tile starts sa pixels before i * ja; for i = 0 the
                     ' first 23 pixels of the tile stay blank.
@@ -171,7 +171,7 @@ Public Class Form2
                     If Not IsNothing(Form1.PictureBox7.Image) And Not IsNothing(Form1.PictureBox8.Image) Then bmp2 = getHenkanBmp(bmp2, CType(Form1.PictureBox7.Image, Bitmap), CType(Form1.PictureBox8.Image, Bitmap))
                     Dim bmp4 As Bitmap
                     bmp4 = New Bitmap(ja, ja)
-                    bmp4.SetResolution(newbmp.HorizontalResolution, newbmp.VerticalResolution)
+                    If newbmp.HorizontalResolution > 0 And newbmp.VerticalResolution > 0 Then bmp4.SetResolution(newbmp.HorizontalResolution, newbmp.VerticalResolution)
                     Dim g4 As Graphics = Graphics.FromImage(bmp4)
                     ' Drawing at -sa drops the margin, so the kept 210 squares join edge to edge
                     ' in bmp3.

@@ -38,14 +38,14 @@ Public Class Form3
 
         Dim bmp1 As Bitmap = pBmp1
 
-        bmp1.SetResolution(pBmp1.VerticalResolution, pBmp1.HorizontalResolution)
+        If pBmp1.HorizontalResolution > 0 And pBmp1.VerticalResolution > 0 Then bmp1.SetResolution(pBmp1.VerticalResolution, pBmp1.HorizontalResolution)
         pb1.Image = bmp1
         pb1.Width = bmp1.Width * 3
         pb1.Height = bmp1.Height * 3
 
         Dim bmp2 As Bitmap = pBmp2
 
-        bmp2.SetResolution(pBmp2.VerticalResolution, pBmp2.HorizontalResolution)
+        If pBmp2.HorizontalResolution > 0 And pBmp2.VerticalResolution > 0 Then bmp2.SetResolution(pBmp2.VerticalResolution, pBmp2.HorizontalResolution)
         pb2.Image = bmp2
         pb2.Width = bmp2.Width * 3
         pb2.Height = bmp2.Height * 3

@@ -67,7 +67,7 @@ Module Module2
         cf.ifft2d(w, srB, siB)
 
         Dim bmp2 As New Bitmap(256, 256)
-        bmp2.SetResolution(bmp1.HorizontalResolution, bmp1.VerticalResolution)
+        If bmp1.HorizontalResolution > 0 And bmp1.VerticalResolution > 0 Then bmp2.SetResolution(bmp1.HorizontalResolution, bmp1.VerticalResolution)
 
         For y = 0 To h - 1
             For x = 0 To w - 1

@@ -2,6 +2,7 @@ Imports moire_jokyoko
 Imports moire_jokyoko.My
 
 Public Class Form1Tests
+    Inherits FormTest
 
     <Fact>
     Public Sub DoHenkanFromFormBShowsSpectraWithZeroFrequencyAtCentre()
