@@ -1,7 +1,8 @@
 Imports System.Reflection
 
 ''' <summary>
-''' Acts as a user would where a job asks through a modal box or the mouse.
+''' Acts as a user would where a job asks through a modal box or the mouse, and makes the images
+''' that the tests open.
 ''' </summary>
 Friend Module Ui
 
@@ -31,38 +32,49 @@ Friend Module Ui
                 If box Is Nothing Then Return
                 t.Stop()
                 answered.Add(box)
-                answers.Dequeue()(box)
+                If answers.Count > 0 Then answers.Dequeue()(box)
             End Sub
         t.Start()
     End Sub
 
-    ''' <summary>How many queued answers no box has taken yet.</summary>
-    Function Unanswered() As Integer
-        Return answers.Count
-    End Function
+    ''' <summary>Drops the answers that no box took, as when a test failed before its box.</summary>
+    Sub Forget()
+        answers.Clear()
+    End Sub
 
     ''' <summary>Raises a mouse event (OnMouseDown, OnMouseMove, OnMouseUp) on a control.</summary>
     Sub Mouse(c As Control, handler As String, x As Integer, y As Integer, Optional button As MouseButtons = MouseButtons.Left)
         c.GetType().GetMethod(handler, BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(c, {New MouseEventArgs(button, 1, x, y, 0)})
     End Sub
 
-    ''' <summary>Raises a control's event with no arguments of its own (OnClick, OnDoubleClick).</summary>
+    ''' <summary>Raises a control's event that has no arguments of its own (OnClick, OnDoubleClick).</summary>
     Sub Raise(c As Control, handler As String)
         c.GetType().GetMethod(handler, BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(c, {EventArgs.Empty})
     End Sub
 
-    ''' <summary>Saves a w x h image with vertical stripes of period 8 pixels in the given format.</summary>
-    Function StripedFile(w As Integer, h As Integer, format As Imaging.ImageFormat) As String
+    ''' <summary>
+    ''' A w x h image whose red has vertical stripes of period 8 pixels around 127 (amplitude 100),
+    ''' whose green is x and whose blue is y, both modulo 256.
+    ''' </summary>
+    Function Striped(w As Integer, h As Integer) As Bitmap
         Dim bm As New Bitmap(w, h)
         For y = 0 To h - 1
             For x = 0 To w - 1
-                Dim s = CInt(127 + 100 * Math.Sin(2 * Math.PI * x / 8))
-                bm.SetPixel(x, y, Color.FromArgb(s, (x + y) Mod 256, 200 - y Mod 100))
+                bm.SetPixel(x, y, Color.FromArgb(CInt(127 + 100 * Math.Sin(2 * Math.PI * x / 8)), x Mod 256, y Mod 256))
             Next
         Next
-        Dim path = IO.Path.Combine(IO.Path.GetTempPath(), Guid.NewGuid().ToString() & "." & format.ToString().ToLower())
-        bm.Save(path, format)
+        Return bm
+    End Function
+
+    ''' <summary>Saves Striped(w, h) in a new temporary file of the given format.</summary>
+    Function StripedFile(w As Integer, h As Integer, format As Imaging.ImageFormat) As String
+        Dim path = TempFile(format.ToString().ToLower())
+        Striped(w, h).Save(path, format)
         Return path
+    End Function
+
+    Function TempFile(extension As String) As String
+        Return IO.Path.Combine(IO.Path.GetTempPath(), Guid.NewGuid().ToString() & "." & extension)
     End Function
 
 End Module
@@ -75,6 +87,7 @@ Public MustInherit Class FormTest
     Implements IDisposable
 
     Public Sub Dispose() Implements IDisposable.Dispose
+        Forget()
         For Each f In Application.OpenForms.Cast(Of Form)().ToList()
             f.Dispose()
         Next
