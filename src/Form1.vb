@@ -816,7 +816,8 @@ Public Class Form1
             PictureBox8.Image = New Bitmap(256, 256)
             Dim bm As New Bitmap(256, 256)
 
-            ' The mask copies pb3's DPI, where it has one, so it lines up with the spectrum it overlays.
+            ' The mask copies pb3's DPI, where it has one, so it lines up with the spectrum it
+            ' overlays.
             If Me.pictureBox3.Image.HorizontalResolution > 0 And Me.pictureBox3.Image.VerticalResolution > 0 Then bm.SetResolution(Me.pictureBox3.Image.HorizontalResolution, Me.pictureBox3.Image.VerticalResolution)
 
             Dim bm3 As New Bitmap(Me.pictureBox3.Image)
