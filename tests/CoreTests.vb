@@ -84,11 +84,6 @@ Public Class CoreTests
         Return bm
     End Function
 
-    ''' <summary>How far red strays from 127 on average along row 9.</summary>
-    Private Function Stray(bm As Bitmap) As Double
-        Return Enumerable.Range(0, 256).Average(Function(x) Math.Abs(bm.GetPixel(x, 9).R - 127))
-    End Function
-
     <Fact>
     Public Sub EmptyMasksGiveTheTileBackWithinRounding()
         Dim tile = Striped(256, 256)
@@ -108,9 +103,9 @@ Public Class CoreTests
     Public Sub OnlyTheImaginaryMaskGreenAbove110RemovesASinesStripes()
         Dim tile = Striped(256, 256)
         Dim none As New Bitmap(256, 256)
-        Assert.InRange(Stray(getHenkanBmp(tile, none, Peaks(110))), 60, 70)
-        Assert.InRange(Stray(getHenkanBmp(tile, Peaks(111), none)), 60, 70)
-        Assert.InRange(Stray(getHenkanBmp(tile, none, Peaks(111))), 0, 1)
+        Assert.InRange(Stray(getHenkanBmp(tile, none, Peaks(110)), 9), 60, 70)
+        Assert.InRange(Stray(getHenkanBmp(tile, Peaks(111), none), 9), 60, 70)
+        Assert.InRange(Stray(getHenkanBmp(tile, none, Peaks(111)), 9), 0, 1)
     End Sub
 
 End Class

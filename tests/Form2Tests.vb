@@ -132,7 +132,7 @@ Public Class Form2Tests
         Dim result As New Bitmap(saved)
         ' Unfiltered, red strays 64 from 127 on average; what the tiles' edges leave is far less.
         For Each y In {100, 300}
-            Assert.InRange(Enumerable.Range(0, 512).Average(Function(x) Math.Abs(result.GetPixel(x, y).R - 127)), 0, 16)
+            Assert.InRange(Stray(result, y), 0, 16)
         Next
     End Sub
 

@@ -66,6 +66,11 @@ Friend Module Ui
         Return bm
     End Function
 
+    ''' <summary>How far red strays from Striped's 127 on average along row y.</summary>
+    Function Stray(bm As Bitmap, y As Integer) As Double
+        Return Enumerable.Range(0, bm.Width).Average(Function(x) Math.Abs(bm.GetPixel(x, y).R - 127))
+    End Function
+
     ''' <summary>Saves Striped(w, h) in a new temporary file of the given format.</summary>
     Function StripedFile(w As Integer, h As Integer, format As Imaging.ImageFormat) As String
         Dim path = TempFile(format.ToString().ToLower())
