@@ -123,6 +123,8 @@ Public Class Form1
             Me.pb1.Image = bmp1
             sizeImage = bmp1.Width
 
+        Else
+            Return
         End If
 
         ' After a load, the spectrum and both masked previews are rebuilt.
@@ -247,6 +249,11 @@ Public Class Form1
         Dim nx As Integer = sizeImage
         Dim ny As Integer = sizeImage
 
+        ' Each image is scaled by its own range.
+        srMaxR = 0 : srMinR = 0 : siMaxR = 0 : siMinR = 0
+        srMaxG = 0 : srMinG = 0 : siMaxG = 0 : siMinG = 0
+        srMaxB = 0 : srMinB = 0 : siMaxB = 0 : siMinB = 0
+
         If (nx <> ny) Then
             MessageBox.Show("nx = ny としてください")
         End If
@@ -354,8 +361,7 @@ Public Class Form1
                 End If
                 siB(i, j) = siDBmagni
 
-                ' The min/max fields start at 0 and are never reset here. Each range always
-                ' contains 0 and only widens over later calls.
+                ' The min/max fields start at 0 for each image, so each range contains 0.
                 If Me.srR(i, j) >= srMaxR Then
                     srMaxR = Me.srR(i, j)
                 End If
@@ -405,15 +411,15 @@ Public Class Form1
         For j = 0 To ny - 1
             For i = 0 To nx - 1
                 ' Linear stretch of the dB range onto 0..255. For example, with min 0 and max 90,
-                ' a value of 45 gives Int(127.5) = 127.
-                ic = sset255(CInt(Int((Me.srR(i, j) - srMinR) / (srMaxR - srMinR) * GMAX)))
-                jc = sset255(CInt(Int((Me.srG(i, j) - srMinG) / (srMaxG - srMinG) * GMAX)))
-                rr = sset255(CInt(Int((Me.srB(i, j) - srMinB) / (srMaxB - srMinB) * GMAX)))
+                ' a value of 45 gives Int(127.5) = 127. An all-zero spectrum stays 0.
+                ic = sset255(CInt(Int((Me.srR(i, j) - srMinR) / Math.Max(srMaxR - srMinR, 1) * GMAX)))
+                jc = sset255(CInt(Int((Me.srG(i, j) - srMinG) / Math.Max(srMaxG - srMinG, 1) * GMAX)))
+                rr = sset255(CInt(Int((Me.srB(i, j) - srMinB) / Math.Max(srMaxB - srMinB, 1) * GMAX)))
                 Me.bmp2.SetPixel(i, j, Color.FromArgb(ic, jc, rr))
 
-                ic = sset255(CInt(Int((Me.siR(i, j) - siMinR) / (siMaxR - siMinR) * GMAX)))
-                jc = sset255(CInt(Int((Me.siG(i, j) - siMinG) / (siMaxG - siMinG) * GMAX)))
-                rr = sset255(CInt(Int((Me.siB(i, j) - siMinB) / (siMaxB - siMinB) * GMAX)))
+                ic = sset255(CInt(Int((Me.siR(i, j) - siMinR) / Math.Max(siMaxR - siMinR, 1) * GMAX)))
+                jc = sset255(CInt(Int((Me.siG(i, j) - siMinG) / Math.Max(siMaxG - siMinG, 1) * GMAX)))
+                rr = sset255(CInt(Int((Me.siB(i, j) - siMinB) / Math.Max(siMaxB - siMinB, 1) * GMAX)))
                 Me.bmp3.SetPixel(i, j, Color.FromArgb(ic, jc, rr))
             Next
         Next
@@ -789,7 +795,7 @@ Public Class Form1
     End Sub
 
     Private Sub MenuItem3_Click_1(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MenuItem3.Click
-        Me.SaveFileDialog1.FileName = "MASK_" & Format(Now, "yyyyMMdd_hhmmss") & ".png"
+        Me.SaveFileDialog1.FileName = "MASK_" & Format(Now, "yyyyMMdd_HHmmss") & ".png"
         If Me.SaveFileDialog1.ShowDialog = Windows.Forms.DialogResult.OK Then
             ' Only PictureBox8 is saved. Every path in this form that changes a mask changes both
             ' boxes the same way, so one file restores both.
@@ -799,7 +805,7 @@ Public Class Form1
 
     Private Sub MenuItem5_Click_1(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MenuItem5.Click
         ' The placeholder follows the same MASK_ naming pattern that saving proposes.
-        Me.openFileDialog1.FileName = "MASK_yyyyMMdd_hhmmss.png"
+        Me.openFileDialog1.FileName = "MASK_yyyyMMdd_HHmmss.png"
         If Me.openFileDialog1.ShowDialog = Windows.Forms.DialogResult.OK Then
             Dim bmp As New Bitmap(openFileDialog1.FileName)
             Me.PictureBox7.Image = bmp

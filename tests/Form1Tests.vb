@@ -56,6 +56,23 @@ Public Class Form1Tests
         Assert.Equal(255, imaginary.GetPixel(96, 128).R)
         Assert.Equal(255, imaginary.GetPixel(160, 128).R)
         Assert.Equal(0, imaginary.GetPixel(96, 100).R)
+        ' A plain square after it is scaled by its own range, and its imaginary part is all zero.
+        Dim plain As New Bitmap(256, 256)
+        Graphics.FromImage(plain).Clear(Color.FromArgb(10, 10, 10))
+        f.doHenkanFromFormB(plain)
+        real = f.pictureBox2.Image
+        imaginary = f.pictureBox3.Image
+        Assert.Equal(255, real.GetPixel(128, 128).R)
+        Assert.Equal(0, imaginary.GetPixel(128, 128).R)
+    End Sub
+
+    <Fact>
+    Public Sub CancellingTheOpenMenuLeavesTheEditorEmpty()
+        Dim f = MyProject.Forms.Form1
+        f.Show()
+        Answer("Cancel")
+        f.GetType().GetMethod("File_Open_Click", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(f, {f, EventArgs.Empty})
+        Assert.Null(f.pictureBox1.Image)
     End Sub
 
     <Fact>
