@@ -26,10 +26,11 @@ Public Class Form2
     Private Sub Button1_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button1.Click
         OpenFileDialog1.FileName = ("画像ﾌｧｲﾙ")
 
-        RootFileName = ""
+        If IsNothing(bmp1) Then RootFileName = ""
         If OpenFileDialog1.ShowDialog() = Windows.Forms.DialogResult.OK Then
             RootFileName = OpenFileDialog1.FileName
             bmp1 = New Bitmap(RootFileName)
+            If Not IsNothing(pb1.Image) Then pb1.Image.Dispose()
             pb1.Image = bmp1
             pb1.Size = pb1.Image.Size
             pb1.Location = New Point(0, 0)
@@ -90,7 +91,7 @@ Public Class Form2
 
         Dim sfd As New SaveFileDialog()
 
-        sfd.FileName = Format(Now, "yyyyMMdd_hhmmss") + ".png"
+        sfd.FileName = Format(Now, "yyyyMMdd_HHmmss") + ".png"
 
         'ダイアログを表示する
         If sfd.ShowDialog() = Windows.Forms.DialogResult.OK Then
@@ -121,6 +122,7 @@ Public Class Form2
         ' Location is zero or negative after dragging, so this copies the square visible in the
         ' 256 Panel1.
         g.DrawImage(bmp1, pictureBox1.Location)
+        g.Dispose()
 
         getTrimmedBitmap = bmp2
         Return getTrimmedBitmap
@@ -166,6 +168,7 @@ Public Class Form2
                     ' Places the image so the tile starts sa pixels before i * ja; for i = 0 the
                     ' first 23 pixels of the tile stay blank.
                     g.DrawImage(newbmp, New Point((0 - (i * ja - sa)), (0 - (j * ja - sa))))
+                    g.Dispose()
                     ' The tile is processed only when both PictureBox7 and PictureBox8 on Form1
                     ' hold images; otherwise it is copied unchanged.
                     If Not IsNothing(Form1.PictureBox7.Image) And Not IsNothing(Form1.PictureBox8.Image) Then bmp2 = getHenkanBmp(bmp2, CType(Form1.PictureBox7.Image, Bitmap), CType(Form1.PictureBox8.Image, Bitmap))
@@ -176,7 +179,10 @@ Public Class Form2
                     ' Drawing at -sa drops the margin, so the kept 210 squares join edge to edge
                     ' in bmp3.
                     g4.DrawImage(bmp2, New Point(0 - sa, 0 - sa))
+                    g4.Dispose()
                     g3.DrawImage(bmp4, i * ja, j * ja)
+                    bmp4.Dispose()
+                    bmp2.Dispose()
                     ' The largest value reached is mapx * mapy - 1, which stays within Maximum.
                     ProgressBar1.Value = i * mapy + j
 
@@ -184,8 +190,9 @@ Public Class Form2
             Next i
 
             ProgressBar1.Value = ProgressBar1.Maximum
+            g3.Dispose()
 
-            sfd.FileName = Format(Now, "yyyyMMdd_hhmmss")
+            sfd.FileName = Format(Now, "yyyyMMdd_HHmmss")
 
             ' [ファイルの種類]に表示される選択肢の指定
             sfd.Filter = "Jpeg Image|*.jpg|Bitmap Image|*.bmp|" + _
