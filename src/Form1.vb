@@ -758,7 +758,7 @@ Public Class Form1
     End Sub
 
 
-    Private Sub Label1_Clickk(ByVal sender As Object, ByVal e As System.EventArgs) Handles Label1.Click
+    Private Sub Label1_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles Label1.Click
         ' Cycles 4 → 2 → 1 → 4 and keeps the label text in step.
         Select Case Me.point_number
             Case 4
