@@ -36,19 +36,15 @@ Public Class Form3
     ''' </summary>
     Public Sub setBMP(ByVal pBmp1 As Bitmap, ByVal pBmp2 As Bitmap)
 
-        Dim bmp1 As Bitmap = pBmp1
+        If pBmp1.HorizontalResolution > 0 And pBmp1.VerticalResolution > 0 Then pBmp1.SetResolution(pBmp1.VerticalResolution, pBmp1.HorizontalResolution)
+        pb1.Image = pBmp1
+        pb1.Width = pBmp1.Width * 3
+        pb1.Height = pBmp1.Height * 3
 
-        If pBmp1.HorizontalResolution > 0 And pBmp1.VerticalResolution > 0 Then bmp1.SetResolution(pBmp1.VerticalResolution, pBmp1.HorizontalResolution)
-        pb1.Image = bmp1
-        pb1.Width = bmp1.Width * 3
-        pb1.Height = bmp1.Height * 3
-
-        Dim bmp2 As Bitmap = pBmp2
-
-        If pBmp2.HorizontalResolution > 0 And pBmp2.VerticalResolution > 0 Then bmp2.SetResolution(pBmp2.VerticalResolution, pBmp2.HorizontalResolution)
-        pb2.Image = bmp2
-        pb2.Width = bmp2.Width * 3
-        pb2.Height = bmp2.Height * 3
+        If pBmp2.HorizontalResolution > 0 And pBmp2.VerticalResolution > 0 Then pBmp2.SetResolution(pBmp2.VerticalResolution, pBmp2.HorizontalResolution)
+        pb2.Image = pBmp2
+        pb2.Width = pBmp2.Width * 3
+        pb2.Height = pBmp2.Height * 3
 
     End Sub
 
