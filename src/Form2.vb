@@ -124,8 +124,7 @@ Public Class Form2
         g.DrawImage(bmp1, pictureBox1.Location)
         g.Dispose()
 
-        getTrimmedBitmap = bmp2
-        Return getTrimmedBitmap
+        Return bmp2
 
 
     End Function
@@ -133,15 +132,14 @@ Public Class Form2
 
     '複数処理
     Private Sub Button4_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button4.Click
-        Dim bmp2, bmp3, newbmp As Bitmap
+        Dim bmp2, bmp3 As Bitmap
         Dim i, j As Integer
 
         Dim sfd As New SaveFileDialog()
         OpenFileDialog1.FileName = ("画像ﾌｧｲﾙ")
         If Not IsNothing(bmp1) And RootFileName <> "" Then
-            newbmp = bmp1
-            bmp3 = New Bitmap(newbmp.Width, newbmp.Height)
-            If newbmp.HorizontalResolution > 0 And newbmp.VerticalResolution > 0 Then bmp3.SetResolution(newbmp.HorizontalResolution, newbmp.VerticalResolution)
+            bmp3 = New Bitmap(bmp1.Width, bmp1.Height)
+            If bmp1.HorizontalResolution > 0 And bmp1.VerticalResolution > 0 Then bmp3.SetResolution(bmp1.HorizontalResolution, bmp1.VerticalResolution)
             Dim g3 As Graphics = Graphics.FromImage(bmp3)
 
 
@@ -153,8 +151,8 @@ Public Class Form2
             sa = (256 - ja) / 2
             ' Tile count per axis comes from size / ja, e.g. a width of 1000 gives 1000 / 210 ≈
             ' 4.76 before ToRoundUp.
-            mapx = ToRoundUp(newbmp.Width / ja, 0)
-            mapy = ToRoundUp(newbmp.Height / ja, 0)
+            mapx = ToRoundUp(bmp1.Width / ja, 0)
+            mapy = ToRoundUp(bmp1.Height / ja, 0)
 
             ProgressBar1.Maximum = mapx * mapy
             ProgressBar1.Minimum = 0
@@ -163,18 +161,18 @@ Public Class Form2
                 For j = 0 To mapy - 1
                     Dim g As Graphics
                     bmp2 = New Bitmap(256, 256)
-                    If newbmp.HorizontalResolution > 0 And newbmp.VerticalResolution > 0 Then bmp2.SetResolution(newbmp.HorizontalResolution, newbmp.VerticalResolution)
+                    If bmp1.HorizontalResolution > 0 And bmp1.VerticalResolution > 0 Then bmp2.SetResolution(bmp1.HorizontalResolution, bmp1.VerticalResolution)
                     g = Graphics.FromImage(bmp2)
                     ' Places the image so the tile starts sa pixels before i * ja; for i = 0 the
                     ' first 23 pixels of the tile stay blank.
-                    g.DrawImage(newbmp, New Point((0 - (i * ja - sa)), (0 - (j * ja - sa))))
+                    g.DrawImage(bmp1, New Point((0 - (i * ja - sa)), (0 - (j * ja - sa))))
                     g.Dispose()
                     ' The tile is processed only when both PictureBox7 and PictureBox8 on Form1
                     ' hold images; otherwise it is copied unchanged.
                     If Not IsNothing(Form1.PictureBox7.Image) And Not IsNothing(Form1.PictureBox8.Image) Then bmp2 = getHenkanBmp(bmp2, CType(Form1.PictureBox7.Image, Bitmap), CType(Form1.PictureBox8.Image, Bitmap))
                     Dim bmp4 As Bitmap
                     bmp4 = New Bitmap(ja, ja)
-                    If newbmp.HorizontalResolution > 0 And newbmp.VerticalResolution > 0 Then bmp4.SetResolution(newbmp.HorizontalResolution, newbmp.VerticalResolution)
+                    If bmp1.HorizontalResolution > 0 And bmp1.VerticalResolution > 0 Then bmp4.SetResolution(bmp1.HorizontalResolution, bmp1.VerticalResolution)
                     Dim g4 As Graphics = Graphics.FromImage(bmp4)
                     ' Drawing at -sa drops the margin, so the kept 210 squares join edge to edge
                     ' in bmp3.
