@@ -445,9 +445,6 @@ Public Class Form1
             MessageBox.Show("nx = ny としてください")
         End If
 
-        nx = sizeImage
-        ny = sizeImage
-
         Me.bmp1 = New Bitmap(Me.pb1.Image)
         For j = 0 To ny - 1
             For i = 0 To nx - 1
@@ -542,9 +539,6 @@ Public Class Form1
         If (nx <> ny) Then
             MessageBox.Show("nx = ny としてください")
         End If
-
-        nx = sizeImage
-        ny = sizeImage
 
         Me.bmp1 = New Bitmap(Me.pb1.Image)
         For j = 0 To ny - 1
