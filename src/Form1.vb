@@ -263,11 +263,11 @@ Public Class Form1
                 Dim c As Color = Me.bmp1.GetPixel(i, j)
 
                 'フーリエ変換するのは、実部のみ（グレースケールとして見たときの輝度）
-                srR(i, j) = Int(c.R)
+                srR(i, j) = c.R
                 siR(i, j) = 0
-                srG(i, j) = Int(c.R)
+                srG(i, j) = c.R
                 siG(i, j) = 0
-                srB(i, j) = Int(c.R)
+                srB(i, j) = c.R
                 siB(i, j) = 0
             Next
         Next
