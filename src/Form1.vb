@@ -227,7 +227,7 @@ Public Class Form1
         Me.bmp2 = New Bitmap(Me.pb2.Width, Me.pb2.Height)
         Me.bmp3 = New Bitmap(Me.pb3.Width, Me.pb3.Height)
 
-        Dim ic, jc As Integer
+        Dim red, green As Integer
         Dim srDR As Double 'デシベル換算
         Dim siDR As Double 'デシベル換算
         Dim srDG As Double 'デシベル換算
@@ -239,7 +239,7 @@ Public Class Form1
         Dim srrG, sriG As Double
         Dim srrB, sriB As Double
 
-        Dim rr As Integer
+        Dim blue As Integer
 
         Dim kijunVal As Double 'この値より小さな値はは0
         Dim srDRmagni, siDRmagni As Double
@@ -412,15 +412,15 @@ Public Class Form1
             For i = 0 To nx - 1
                 ' Linear stretch of the dB range onto 0..255. For example, with min 0 and max 90,
                 ' a value of 45 gives Int(127.5) = 127. An all-zero spectrum stays 0.
-                ic = sset255(CInt(Int((Me.srR(i, j) - srMinR) / Math.Max(srMaxR - srMinR, 1) * GMAX)))
-                jc = sset255(CInt(Int((Me.srG(i, j) - srMinG) / Math.Max(srMaxG - srMinG, 1) * GMAX)))
-                rr = sset255(CInt(Int((Me.srB(i, j) - srMinB) / Math.Max(srMaxB - srMinB, 1) * GMAX)))
-                Me.bmp2.SetPixel(i, j, Color.FromArgb(ic, jc, rr))
+                red = sset255(CInt(Int((Me.srR(i, j) - srMinR) / Math.Max(srMaxR - srMinR, 1) * GMAX)))
+                green = sset255(CInt(Int((Me.srG(i, j) - srMinG) / Math.Max(srMaxG - srMinG, 1) * GMAX)))
+                blue = sset255(CInt(Int((Me.srB(i, j) - srMinB) / Math.Max(srMaxB - srMinB, 1) * GMAX)))
+                Me.bmp2.SetPixel(i, j, Color.FromArgb(red, green, blue))
 
-                ic = sset255(CInt(Int((Me.siR(i, j) - siMinR) / Math.Max(siMaxR - siMinR, 1) * GMAX)))
-                jc = sset255(CInt(Int((Me.siG(i, j) - siMinG) / Math.Max(siMaxG - siMinG, 1) * GMAX)))
-                rr = sset255(CInt(Int((Me.siB(i, j) - siMinB) / Math.Max(siMaxB - siMinB, 1) * GMAX)))
-                Me.bmp3.SetPixel(i, j, Color.FromArgb(ic, jc, rr))
+                red = sset255(CInt(Int((Me.siR(i, j) - siMinR) / Math.Max(siMaxR - siMinR, 1) * GMAX)))
+                green = sset255(CInt(Int((Me.siG(i, j) - siMinG) / Math.Max(siMaxG - siMinG, 1) * GMAX)))
+                blue = sset255(CInt(Int((Me.siB(i, j) - siMinB) / Math.Max(siMaxB - siMinB, 1) * GMAX)))
+                Me.bmp3.SetPixel(i, j, Color.FromArgb(red, green, blue))
             Next
         Next
 
