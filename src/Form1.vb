@@ -620,7 +620,7 @@ Public Class Form1
     Dim clicked As Boolean
 
     Sub set_point(ByVal e As System.Windows.Forms.MouseEventArgs)
-        Dim point_width As Integer = 1
+        Dim cursor_width As Integer = 1
 
         ' The left button paints the mask, and any other button erases it.
         isLeft = True
@@ -636,23 +636,22 @@ Public Class Form1
             Dim bmp As New Bitmap(.Image)
 
             If point_number = 4 Or point_number = 2 Or point_number = 1 Then
-                ' The local point_width of 1 gives CInt(0.5), which rounds to even 0, so the
-                ' square is centred on the cursor. Its size comes from the field point_width
-                ' inside doPointRect.
-                doPointRect(e.X - CInt(point_width / 2), e.Y - CInt(point_width / 2), bmp)
+                ' A cursor_width of 1 gives CInt(0.5), which rounds to even 0, so the square is
+                ' centred on the cursor. Its size comes from point_width inside doPointRect.
+                doPointRect(e.X - CInt(cursor_width / 2), e.Y - CInt(cursor_width / 2), bmp)
             End If
             ' Mode 4 adds the two quarter-turn rotations about (128,128). A click at (100,40) also
             ' marks (216,100) and (40,156).
             If point_number = 4 Then
-                doPointRect(256 - e.Y - CInt(point_width / 2), e.X - CInt(point_width / 2), bmp)
+                doPointRect(256 - e.Y - CInt(cursor_width / 2), e.X - CInt(cursor_width / 2), bmp)
             End If
             If point_number = 4 Then
-                doPointRect(e.Y - CInt(point_width / 2), 256 - e.X - CInt(point_width / 2), bmp)
+                doPointRect(e.Y - CInt(cursor_width / 2), 256 - e.X - CInt(cursor_width / 2), bmp)
             End If
             ' Modes 2 and 4 also mark the point mirrored through (128,128). For example, a click
             ' at (100,40) also marks (156,216).
             If point_number = 4 Or point_number = 2 Then
-                doPointRect(256 - e.X - CInt(point_width / 2), 256 - e.Y - CInt(point_width / 2), bmp)
+                doPointRect(256 - e.X - CInt(cursor_width / 2), 256 - e.Y - CInt(cursor_width / 2), bmp)
             End If
 
             Me.PictureBox7.Image = bmp
@@ -663,16 +662,16 @@ Public Class Form1
         With Me.PictureBox8
             Dim bmp As New Bitmap(.Image)
             If point_number = 4 Or point_number = 2 Or point_number = 1 Then
-                doPointRect(e.X - CInt(point_width / 2), e.Y - CInt(point_width / 2), bmp)
+                doPointRect(e.X - CInt(cursor_width / 2), e.Y - CInt(cursor_width / 2), bmp)
             End If
             If point_number = 4 Then
-                doPointRect(256 - e.Y - CInt(point_width / 2), e.X - CInt(point_width / 2), bmp)
+                doPointRect(256 - e.Y - CInt(cursor_width / 2), e.X - CInt(cursor_width / 2), bmp)
             End If
             If point_number = 4 Then
-                doPointRect(e.Y - CInt(point_width / 2), 256 - e.X - CInt(point_width / 2), bmp)
+                doPointRect(e.Y - CInt(cursor_width / 2), 256 - e.X - CInt(cursor_width / 2), bmp)
             End If
             If point_number = 4 Or point_number = 2 Then
-                doPointRect(256 - e.X - CInt(point_width / 2), 256 - e.Y - CInt(point_width / 2), bmp)
+                doPointRect(256 - e.X - CInt(cursor_width / 2), 256 - e.Y - CInt(cursor_width / 2), bmp)
             End If
             Me.PictureBox8.Image = bmp
         End With
