@@ -66,7 +66,7 @@ Module Module2
         cf.ifft2d(w, srG, siG)
         cf.ifft2d(w, srB, siB)
 
-        Dim bmp2 As New Bitmap(256, 256)
+        Dim bmp2 As New Bitmap(w, h)
         If bmp1.HorizontalResolution > 0 And bmp1.VerticalResolution > 0 Then bmp2.SetResolution(bmp1.HorizontalResolution, bmp1.VerticalResolution)
 
         For y = 0 To h - 1
